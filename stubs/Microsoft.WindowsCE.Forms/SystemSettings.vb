@@ -1,0 +1,21 @@
+' Stand-in for the device framework's screen settings: the stand-in screen's orientation is
+' held for the running process; no real screen is turned.
+Public Enum ScreenOrientation
+    Angle0
+    Angle90
+    Angle180
+    Angle270
+End Enum
+
+Public NotInheritable Class SystemSettings
+    Private Shared orientation As ScreenOrientation = ScreenOrientation.Angle0
+
+    Public Shared Property ScreenOrientation() As ScreenOrientation
+        Get
+            Return orientation
+        End Get
+        Set(ByVal value As ScreenOrientation)
+            orientation = value
+        End Set
+    End Property
+End Class
