@@ -13,7 +13,7 @@ Module Module1
                 ' Run regular app
                 Application.Run(New Form1())
             Else
-                Dim ex As ApplicationException
+                Dim ex As Exception
                 ' Parse arguments
                 Try
                     ' Only the first argument is read, and the help text goes to the console.
