@@ -8,14 +8,5 @@ Public Enum ScreenOrientation
 End Enum
 
 Public NotInheritable Class SystemSettings
-    Private Shared orientation As ScreenOrientation = ScreenOrientation.Angle0
-
-    Public Shared Property ScreenOrientation() As ScreenOrientation
-        Get
-            Return orientation
-        End Get
-        Set(ByVal value As ScreenOrientation)
-            orientation = value
-        End Set
-    End Property
+    Public Shared ScreenOrientation As ScreenOrientation
 End Class
