@@ -46,12 +46,12 @@ Public Class PostUpdateTests
     End Sub
 
     <Fact>
-    Public Sub FolderIsMergedOverDestination()
+    Public Sub FolderWithoutFifthArgumentIsMergedOverDestination()
         MakeFile("src/a.txt", "new a")
         MakeFile("src/sub/b.txt", "new b")
         MakeFile("dst/a.txt", "old a")
         MakeFile("dst/keep.txt", "kept")
-        Dim output As String = RunPostUpdate("ProfWEC", "no-such-process", Path.Combine(work, "src"), Path.Combine(work, "dst"), "0")
+        Dim output As String = RunPostUpdate("ProfWEC", "no-such-process", Path.Combine(work, "src"), Path.Combine(work, "dst"))
         Assert.Contains("Set_SoftReset(1)", output)
         Assert.Equal("new a", File.ReadAllText(Path.Combine(work, "dst/a.txt")))
         Assert.Equal("new b", File.ReadAllText(Path.Combine(work, "dst/sub/b.txt")))

@@ -70,7 +70,7 @@ Module MainModule
                 File.Copy(sourcePath, destinationPath)
                 File.Delete(sourcePath)
             ElseIf (Directory.Exists(sourcePath)) Then
-                deleteBeforeCopy = (args(4) = "1")
+                deleteBeforeCopy = (args.Length > 4 AndAlso args(4) = "1")
 
                 If (deleteBeforeCopy) Then
                     FilePath.DeleteDirectory(destinationPath)
