@@ -20,12 +20,17 @@ Module Module1
 
         Dim device_snapshot As New Bitmap(device_width, device_height, PixelFormat.Format32bppRgb)
 
-        Dim device_snapshot_hdc As IntPtr = Graphics.FromImage(device_snapshot).GetHdc
+        Dim device_snapshot_graphics As Graphics = Graphics.FromImage(device_snapshot)
+        Dim device_snapshot_hdc As IntPtr = device_snapshot_graphics.GetHdc
 
         ' A zero window handle gives a device context for the whole screen, not just one window.
         Dim wind_hdc As IntPtr = GetDC(System.IntPtr.Zero)
 
         BitBlt(device_snapshot_hdc, 0, 0, device_width, device_height, wind_hdc, 0, 0, SRCCOPY)
+        ReleaseDC(System.IntPtr.Zero, wind_hdc)
+        ' Releasing the bitmap's device context puts the copied pixels into the bitmap before it is saved.
+        device_snapshot_graphics.ReleaseHdc(device_snapshot_hdc)
+        device_snapshot_graphics.Dispose()
 
         ' A relative name, so the file lands in the working folder.
         device_snapshot.Save("Capt.jpeg", ImageFormat.Jpeg)
