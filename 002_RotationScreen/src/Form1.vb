@@ -31,7 +31,7 @@ Public Class Form1
 
     Private Sub CenterForm()
 
-        FormBorderStyle = 0
+        FormBorderStyle = FormBorderStyle.None
 
         With Screen.PrimaryScreen.Bounds
 
@@ -129,7 +129,7 @@ Public Class Form1
                             If InStr(XMLData_Value, "RotationScreen.exe") Then
                                 XMLData_Node.Attributes("param").Value = ChangeValue
                                 b_Result = True
-                                MsgBox("successfully changed!", 0, "add StartUpManager...")
+                                MsgBox("successfully changed!", MsgBoxStyle.OkOnly, "add StartUpManager...")
                             End If
                         Next
                         ' The file is written back even when no entry matched. Creating the new
@@ -149,7 +149,7 @@ Public Class Form1
                     'now I can imported the node where I decide by any number of ways to.
                     XMLData_Doc.DocumentElement.PrependChild(XMLData_NewNode)
                     XMLData_Doc.Save(sPfad)
-                    MsgBox("successfully added!", 0, "add StartUpManager...")
+                    MsgBox("successfully added!", MsgBoxStyle.OkOnly, "add StartUpManager...")
 
                 End If
             Else
