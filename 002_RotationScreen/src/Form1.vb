@@ -103,7 +103,6 @@ Public Class Form1
         Dim XMLData_NodeList As XmlNodeList
         Dim XMLData_Node As XmlNode
         Dim XMLData_NewNode As XmlElement
-        Dim XMLData_RowNumber As Integer
         Dim XMLData_Value As String
         Dim b_Result As Boolean = False
 
@@ -161,7 +160,7 @@ Public Class Form1
             XMLStartUpMngr = True
 
         Catch objEx As Exception
-            MsgBox(objEx.Message.ToString, , Nothing)
+            MsgBox(objEx.Message, , Nothing)
             XMLStartUpMngr = False
         End Try
 

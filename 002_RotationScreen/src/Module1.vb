@@ -17,11 +17,11 @@ Module Module1
                 ' Parse arguments
                 Try
                     ' Only the first argument is read, and the help text goes to the console.
-                    If args(0).ToString = "/?" Or args(0).ToString = "-/" Or args(0).ToString = "/help" Then
+                    If args(0) = "/?" Or args(0) = "-/" Or args(0) = "/help" Then
                         Console.WriteLine("use RotationScreen with Parameter 0 or 90 or 180 or 270")
                     Else
                         ' Rotate screen per first arg
-                        Select Case args(0).ToString
+                        Select Case args(0)
                             ' The string argument is compared as a number, so "90" and "90.0" both
                             ' match. A non-numeric argument throws and is reported below, and any
                             ' other number changes nothing.
